@@ -69,11 +69,10 @@ Public Class DataClass
     End Property
 
     ''' <summary>
-    ''' This property reads and writes mThreshold and is shown with the white-recognition
-    ''' description. The 1-255 range is not enforced.
+    ''' The 1-255 range is not enforced.
     ''' </summary>
     <Category("(3) Filters"), Browsable(True), Description("Threshold for white recognition (1-255)"), DesignOnly(False), DefaultValue(""), Bindable(False), [ReadOnly](False)> _
-    Public Property ClipMargin() As Integer
+    Public Property Threshold() As Integer
         Get
             Return mThreshold
         End Get
@@ -83,11 +82,8 @@ Public Class DataClass
 
     End Property
 
-    ''' <summary>
-    ''' This property reads and writes mClipMargin and is shown with the clip-margin description.
-    ''' </summary>
     <Category("(3) Filters"), Browsable(True), Description("Clip Margin (discard area arround the picture) in pixels"), DesignOnly(False), DefaultValue(""), Bindable(False), [ReadOnly](False)> _
-    Public Property Threshold() As Integer
+    Public Property ClipMargin() As Integer
         Get
             Return mClipMargin
         End Get
