@@ -181,8 +181,8 @@ Public Class clsEdges
     End Sub
 
     ''' <summary>
-    ''' Sets each byte to the largest absolute difference between it and its neighbours in the
-    ''' previous and next rows, or to 0 below threshold. Left and right neighbours take no part.
+    ''' Sets each byte to the largest absolute difference between it and its eight neighbours, or
+    ''' to 0 below threshold.
     ''' </summary>
     Public Sub EdgeDetectHomogenity(ByVal b As System.Drawing.Bitmap, ByVal threshold As Byte)
         'rozdil od osmi okolnich pixelu
@@ -219,17 +219,18 @@ Public Class clsEdges
 
         For i = 1 To b.Height - 1
             For j = 1 To nOffset - 3
-                ' Six neighbours: three in the following row and three in the previous row.
+                ' Eight neighbours: three in the following row, three in the previous row, left and right.
                 nNeighPos1 = nPos2 + stride - 3
                 nNeighPos2 = nPos2 + stride
                 nNeighPos3 = nPos2 + stride + 3
                 nNeighPos4 = nPos2 - stride
                 nNeighPos5 = nPos2 - stride - 3
                 nNeighPos6 = nPos2 - stride + 3
+                nNeighPos7 = nPos2 - 3
+                nNeighPos8 = nPos2 + 3
 
 
                 If (nNeighPos1 < p2.Length And nNeighPos1 >= 0 And nNeighPos2 < p2.Length And nNeighPos2 >= 0 And nNeighPos3 < p2.Length And nNeighPos3 >= 0 And nNeighPos4 < p2.Length And nNeighPos4 >= 0 And nNeighPos4 < p2.Length And nNeighPos4 >= 0 And nNeighPos5 < p2.Length And nNeighPos5 >= 0 And nNeighPos6 < p2.Length And nNeighPos6 >= 0) Then
-                    ' Some neighbours are compared twice, which leaves the maximum unchanged.
                     A = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos1)))
 
                     nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos2)))
@@ -241,13 +242,13 @@ Public Class clsEdges
                     nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos4)))
                     If nDiff > A Then A = nDiff
 
-                    nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos2)))
+                    nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos7)))
                     If nDiff > A Then A = nDiff
 
                     nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos5)))
                     If nDiff > A Then A = nDiff
 
-                    nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos4)))
+                    nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos8)))
                     If nDiff > A Then A = nDiff
 
                     nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos6)))

@@ -52,4 +52,17 @@ Public Class FilterTests
         Edges.EdgeEnhance(Weak, 40)
         Assert.Equal(80, Weak.GetPixel(1, 1).R)
     End Sub
+
+    <Fact>
+    Public Sub EdgeDetectHomogenityLightsAllEightNeighbours()
+        Dim Values(7, 7) As Integer
+        Values(3, 3) = 255
+        Dim b As Bitmap = Gray(Values)
+        Edges.EdgeDetectHomogenity(b, 10)
+        For y As Integer = 0 To 7
+            For x As Integer = 0 To 7
+                Assert.Equal(If(Math.Abs(x - 3) <= 1 And Math.Abs(y - 3) <= 1, 255, 0), CInt(b.GetPixel(x, y).R))
+            Next
+        Next
+    End Sub
 End Class
