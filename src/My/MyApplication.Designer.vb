@@ -5,5 +5,9 @@ Option Explicit On
 Namespace My
 
     Partial Friend Class MyApplication
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.PixelSurf.frmMain
+        End Sub
     End Class
 End Namespace
