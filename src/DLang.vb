@@ -19,6 +19,7 @@ Public Class DLang
         Dim aFile As System.IO.StreamReader
         aFile = My.Computer.FileSystem.OpenTextFileReader(mvarLangFile)
         LngRow = aFile.ReadLine
+        aFile.Close()
         CountLanguages = LngRow.Split(vbTab)
     End Function
     ''' <summary>
@@ -30,6 +31,7 @@ Public Class DLang
         Dim aFile As System.IO.StreamReader
         aFile = My.Computer.FileSystem.OpenTextFileReader(mvarLangFile)
         LngRow = aFile.ReadToEnd()
+        aFile.Close()
         LangLines = LngRow.Split(vbCrLf)
         mvarLangOff = LangOff
         SetLanguage = LangLines.Count
