@@ -102,6 +102,7 @@ Public Class clsEdges
 
         b.UnlockBits(bmData1)
         bc.UnlockBits(bmData2)
+        bc.Dispose()
     End Sub
     ''' <summary>
     ''' Same calculation as EdgeDetectDifference, with values below threshold set to 0. The inner
@@ -178,6 +179,7 @@ Public Class clsEdges
 
         b.UnlockBits(bmData1)
         bc.UnlockBits(bmData2)
+        bc.Dispose()
     End Sub
 
     ''' <summary>
@@ -268,6 +270,7 @@ Public Class clsEdges
 
         b.UnlockBits(bmData1)
         bc.UnlockBits(bmData2)
+        bc.Dispose()
 
 
     End Sub
@@ -348,6 +351,7 @@ Public Class clsEdges
 
         b.UnlockBits(bmData1)
         bc.UnlockBits(bmData2)
+        bc.Dispose()
 
         ' Always True; failures show only as exceptions.
         EdgeEnhance = True
