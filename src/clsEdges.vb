@@ -24,19 +24,21 @@ Public Class clsEdges
         Dim Scan0 As System.IntPtr = bmData1.Scan0
         Dim Scan02 As System.IntPtr = bmData2.Scan0
 
-        ' The buffer holds Width*3 bytes for every row, so a 100x50 image gives 15000 bytes.
-        Dim p((b.Height * b.Width * 3) - 1) As Byte
-        Dim p2((b.Height * b.Width * 3) - 1) As Byte
+        ' The buffer holds stride bytes for every row, padding included, so a 100x50 image gives
+        ' 15000 bytes.
+        Dim p((b.Height * stride) - 1) As Byte
+        Dim p2((b.Height * stride) - 1) As Byte
 
-        Runtime.InteropServices.Marshal.Copy(Scan0, p, 0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(Scan0, p, 0, b.Height * stride)
 
-        Runtime.InteropServices.Marshal.Copy(Scan02, p2, 0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(Scan02, p2, 0, b.Height * stride)
 
         ' Bytes of pixel data per row, for example 1920 for an image 640 pixels wide.
         Dim nOffset As Integer = bc.Width * 3
 
         Dim A, nDiff As Integer
-        Dim C As Integer = 0
+        ' Moves the positions from the end of one row to the second pixel of the next.
+        Dim C As Integer = stride - nOffset + 3
 
         Dim i, j As Integer
         Dim nPos1, nPos2 As Integer
@@ -44,8 +46,8 @@ Public Class clsEdges
 
         Dim nNeighPos1, nNeighPos2, nNeighPos3, nNeighPos4, nNeighPos5, nNeighPos6, nNeighPos7, nNeighPos8 As Integer
 
-        ' Starts at the second pixel of the second row, so the first row and the first pixel are
-        ' never written.
+        ' Starts at the second pixel of the second row, so the first row and the first pixel of
+        ' each row are never written.
         nPos1 = stride + 3
         nPos2 = stride + 3
 
@@ -98,7 +100,7 @@ Public Class clsEdges
 
         ' The results must be copied back before UnlockBits, because Scan0 is only valid while the
         ' bits are locked.
-        Runtime.InteropServices.Marshal.Copy(p, 0, Scan0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(p, 0, Scan0, b.Height * stride)
 
         b.UnlockBits(bmData1)
         bc.UnlockBits(bmData2)
@@ -119,17 +121,17 @@ Public Class clsEdges
         Dim Scan0 As System.IntPtr = bmData1.Scan0
         Dim Scan02 As System.IntPtr = bmData2.Scan0
 
-        Dim p((b.Height * b.Width * 3) - 1) As Byte
-        Dim p2((b.Height * b.Width * 3) - 1) As Byte
+        Dim p((b.Height * stride) - 1) As Byte
+        Dim p2((b.Height * stride) - 1) As Byte
 
-        Runtime.InteropServices.Marshal.Copy(Scan0, p, 0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(Scan0, p, 0, b.Height * stride)
 
-        Runtime.InteropServices.Marshal.Copy(Scan02, p2, 0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(Scan02, p2, 0, b.Height * stride)
 
         Dim nOffset As Integer = bc.Width * 3
 
         Dim A, nDiff As Integer
-        Dim C As Integer = 0
+        Dim C As Integer = stride - nOffset + 1
 
         Dim i, j As Integer
         Dim nPos1, nPos2 As Integer
@@ -175,7 +177,7 @@ Public Class clsEdges
             nPos2 += C
         Next i
 
-        Runtime.InteropServices.Marshal.Copy(p, 0, Scan0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(p, 0, Scan0, b.Height * stride)
 
         b.UnlockBits(bmData1)
         bc.UnlockBits(bmData2)
@@ -197,17 +199,17 @@ Public Class clsEdges
         Dim Scan0 As System.IntPtr = bmData1.Scan0
         Dim Scan02 As System.IntPtr = bmData2.Scan0
 
-        Dim p((b.Height * b.Width * 3) - 1) As Byte
-        Dim p2((b.Height * b.Width * 3) - 1) As Byte
+        Dim p((b.Height * stride) - 1) As Byte
+        Dim p2((b.Height * stride) - 1) As Byte
 
-        Runtime.InteropServices.Marshal.Copy(Scan0, p, 0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(Scan0, p, 0, b.Height * stride)
 
-        Runtime.InteropServices.Marshal.Copy(Scan02, p2, 0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(Scan02, p2, 0, b.Height * stride)
 
         Dim nOffset As Integer = bc.Width * 3
 
         Dim A, nDiff As Integer
-        Dim C As Integer = 0
+        Dim C As Integer = stride - nOffset + 3
 
         Dim i, j As Integer
 
@@ -266,7 +268,7 @@ Public Class clsEdges
             nPos2 += C
         Next i
 
-        Runtime.InteropServices.Marshal.Copy(p, 0, Scan0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(p, 0, Scan0, b.Height * stride)
 
         b.UnlockBits(bmData1)
         bc.UnlockBits(bmData2)
@@ -289,17 +291,17 @@ Public Class clsEdges
         Dim Scan0 As System.IntPtr = bmData1.Scan0
         Dim Scan02 As System.IntPtr = bmData2.Scan0
 
-        Dim p((b.Height * b.Width * 3) - 1) As Byte
-        Dim p2((b.Height * b.Width * 3) - 1) As Byte
+        Dim p((b.Height * stride) - 1) As Byte
+        Dim p2((b.Height * stride) - 1) As Byte
 
-        Runtime.InteropServices.Marshal.Copy(Scan0, p, 0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(Scan0, p, 0, b.Height * stride)
 
-        Runtime.InteropServices.Marshal.Copy(Scan02, p2, 0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(Scan02, p2, 0, b.Height * stride)
 
         Dim nOffset As Integer = bc.Width * 3
 
         Dim A, nDiff As Integer
-        Dim C As Integer = 0
+        Dim C As Integer = stride - nOffset + 3
 
         Dim i, j As Integer
         Dim nPos1, nPos2 As Integer
@@ -347,7 +349,7 @@ Public Class clsEdges
             nPos2 += C
         Next i
 
-        Runtime.InteropServices.Marshal.Copy(p, 0, Scan0, b.Height * b.Width * 3)
+        Runtime.InteropServices.Marshal.Copy(p, 0, Scan0, b.Height * stride)
 
         b.UnlockBits(bmData1)
         bc.UnlockBits(bmData2)
