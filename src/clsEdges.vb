@@ -234,7 +234,7 @@ Public Class clsEdges
                 nNeighPos8 = nPos2 + 3
 
 
-                If (nNeighPos1 < p2.Length And nNeighPos1 >= 0 And nNeighPos2 < p2.Length And nNeighPos2 >= 0 And nNeighPos3 < p2.Length And nNeighPos3 >= 0 And nNeighPos4 < p2.Length And nNeighPos4 >= 0 And nNeighPos4 < p2.Length And nNeighPos4 >= 0 And nNeighPos5 < p2.Length And nNeighPos5 >= 0 And nNeighPos6 < p2.Length And nNeighPos6 >= 0) Then
+                If (nNeighPos1 < p2.Length And nNeighPos1 >= 0 And nNeighPos2 < p2.Length And nNeighPos2 >= 0 And nNeighPos3 < p2.Length And nNeighPos3 >= 0 And nNeighPos4 < p2.Length And nNeighPos4 >= 0 And nNeighPos5 < p2.Length And nNeighPos5 >= 0 And nNeighPos6 < p2.Length And nNeighPos6 >= 0) Then
                     A = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos1)))
 
                     nDiff = Math.Abs(CInt(p2(nPos2)) - CInt(p2(nNeighPos2)))
@@ -338,7 +338,7 @@ Public Class clsEdges
                     ' Unlike the other filters, A equal to threshold changes nothing here. With a
                     ' byte of 80 and a threshold of 40, an A of 150 gives 150, while an A of 30
                     ' leaves 80.
-                    If (A > threshold) And (A > p(nPos1)) Then p(nPos1) = CByte(Math.Max(CInt(p(nPos1)), A))
+                    If (A > threshold) And (A > p(nPos1)) Then p(nPos1) = CByte(Math.Max(p(nPos1), A))
 
                 End If
 
